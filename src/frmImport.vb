@@ -57,12 +57,9 @@ Partial Public Class frmImport
     'Constantes
     Private Const NOTPRESENT As Integer = -1
     Private Const FIELD_SEP As String = "¤"
-    Private Const maxFournLength As Integer = 32
     Private Const maxCatLength As Integer = 50
     Private Const maxSCatLength As Integer = 50
     Private Const maxModelLength As Integer = 25
-    Private Const maxCritLength As Integer = 30
-    Private Const maxTailLongLength As Integer = 10
     Private Const maxCoulLength As Integer = 25
     ''' <summary>
     ''' Holds the same character as FIELD_SEP but is a separate constant, so editing one leaves the
