@@ -1,0 +1,127 @@
+Imports System.Collections.Concurrent
+Imports System.Reflection
+Imports System.Threading
+
+''' <summary>
+''' Runs ImportProduit as a user starts it: its entry point, with the given arguments, on a thread of
+''' its own. The test drives the main window from its own thread: a WinForms timer of the program's
+''' thread runs the test's reads and clicks there, between the window's events and inside its modal
+''' dialogs; the test answers the message boxes and error lists that the program shows (Mono's
+''' MessageBox is a form of its own, found in Application.OpenForms).
+''' </summary>
+Public NotInheritable Class AppSession
+    Implements IDisposable
+
+    Private ReadOnly uiThread As Thread
+    Private ReadOnly work As New ConcurrentQueue(Of Action)
+    Public ReadOnly Property Form As frmImport
+
+    Public Sub New(ByVal ParamArray args() As String)
+        uiThread = New Thread(Sub() Start(args))
+        uiThread.SetApartmentState(ApartmentState.STA)
+        uiThread.IsBackground = True
+        uiThread.Start()
+        Form = WaitFor(Function() Application.OpenForms.OfType(Of frmImport).FirstOrDefault(Function(f) f.Visible))
+        Read(Function() Form.Visible)
+    End Sub
+
+    ''' <summary>
+    ''' Mono's application base reads its command line from the process, not from the arguments
+    ''' of Run: the arguments are put where it keeps them, in this thread's My.Application, before
+    ''' the entry point runs with them.
+    ''' </summary>
+    Private Sub Start(ByVal args() As String)
+        GetType(Microsoft.VisualBasic.ApplicationServices.ConsoleApplicationBase).GetField("arguments", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Global.ImportProduit.My.MyProject.Application, Array.AsReadOnly(args))
+        Dim pump As New System.Windows.Forms.Timer With {.Interval = 20}
+        AddHandler pump.Tick, Sub()
+                                  Dim action As Action = Nothing
+                                  While work.TryDequeue(action)
+                                      action()
+                                  End While
+                              End Sub
+        pump.Start()
+        GetType(frmImport).Assembly.EntryPoint.Invoke(Nothing, New Object() {args})
+    End Sub
+
+    Public Shared Function WaitFor(Of T As Class)(ByVal find As Func(Of T), Optional ByVal seconds As Integer = 60) As T
+        Dim limit As Date = Date.Now.AddSeconds(seconds)
+        Do
+            Dim found As T = Nothing
+            Try
+                found = find()
+            Catch ex As InvalidOperationException
+                ' The form list changed while it was read: look again.
+            End Try
+            If found IsNot Nothing Then
+                Return found
+            End If
+            If Date.Now > limit Then
+                Throw New TimeoutException("Nothing came within " & seconds & " s.")
+            End If
+            Thread.Sleep(50)
+        Loop
+    End Function
+
+    ''' <summary>Runs getter on the program's thread and gives its result.</summary>
+    Public Function Read(Of T)(ByVal getter As Func(Of T)) As T
+        Dim result As T = Nothing
+        Dim failure As Exception = Nothing
+        Using done As New ManualResetEventSlim
+            work.Enqueue(Sub()
+                             Try
+                                 result = getter()
+                             Catch ex As Exception
+                                 failure = ex
+                             End Try
+                             done.Set()
+                         End Sub)
+            If Not done.Wait(60000) Then
+                Throw New TimeoutException("The program's thread did not answer.")
+            End If
+        End Using
+        If failure IsNot Nothing Then
+            Throw New TargetInvocationException(failure)
+        End If
+        Return result
+    End Function
+
+    Public Sub Run(ByVal action As Action)
+        Read(Function()
+                 action()
+                 Return True
+             End Function)
+    End Sub
+
+    ''' <summary>Clicks without waiting: the click may open a modal dialog.</summary>
+    Public Sub Click(ByVal button As Button)
+        work.Enqueue(AddressOf button.PerformClick)
+    End Sub
+
+    ''' <summary>
+    ''' Waits for the next message box or error list, closes it with the given answer and gives its
+    ''' title and text.
+    ''' </summary>
+    Public Function Answer(Optional ByVal result As DialogResult = DialogResult.OK) As String
+        Dim dialog As Form = WaitFor(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(
+            Function(f) f.Visible AndAlso (TypeOf f Is frmErrorList OrElse f.GetType().Name = "MessageBoxForm")))
+        Return Read(Function()
+                        Dim text As String = dialog.Text & ": " & DialogText(dialog)
+                        dialog.DialogResult = result
+                        Return text
+                    End Function)
+    End Function
+
+    Private Shared Function DialogText(ByVal dialog As Form) As String
+        If TypeOf dialog Is frmErrorList Then
+            Return CType(dialog, frmErrorList).lblDesc.Text & vbLf & CType(dialog, frmErrorList).tbError.Text
+        End If
+        Return CStr(dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog))
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If uiThread.IsAlive Then
+            work.Enqueue(AddressOf Form.Close)
+            uiThread.Join(30000)
+        End If
+    End Sub
+End Class
