@@ -182,7 +182,7 @@ Pass1Next:
                     If CheckEAN(currentFields(orderEAN), zeEANCode) Then
                         ' "¤" marks a code accepted only through auto-replace. Such lines are
                         ' never checked for duplicate EANs.
-                        If zeEANCode <> "¤" Then
+                        If Not zeEANCode.StartsWith("¤") Then
                             ' Duplicates are compared on the raw field, not the completed code. A
                             ' 12-digit code and its 13-digit form are not seen as equal.
                             If allEANCodes.ContainsKey(currentFields(orderEAN)) Then
@@ -281,7 +281,8 @@ Pass1Next:
     End Function
     ''' <summary>
     ''' A 13-digit code is kept as it is. A 12-digit code gets its check digit appended only when
-    ''' auto-complete is on. Anything else passes only under auto-replace, as "¤". changedCode is
+    ''' auto-complete is on. Anything else passes only under auto-replace, as "¤" followed by the
+    ''' code it replaces. changedCode is
     ''' left unchanged when False is returned.
     ''' </summary>
     Private Function CheckEAN(initialCode As String, ByRef changedCode As String) As Boolean
@@ -303,7 +304,7 @@ Pass1Next:
         End If
 
         If Not isOK AndAlso chkAutoReplaceEAN.Checked Then
-            changedCode = "¤"
+            changedCode = "¤" & initialCode
             isOK = True
         End If
 

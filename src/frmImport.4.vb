@@ -307,8 +307,8 @@ Partial Public Class frmImport
                 If orderEAN <> -1 Then
                     CheckEAN(fields(orderEAN), EANStr)
                     art.EAN = EANStr
-                    ' A value of "¤" skips the database lookup.
-                    If EANStr <> "¤" Then
+                    ' A value starting with "¤" skips the database lookup.
+                    If Not EANStr.StartsWith("¤") Then
                         ' idArt is reset to -1 before each run so that -1 afterwards means no
                         ' article has this EAN.
                         myTSExists.ChangeParamValue("idArt", -1, False)
@@ -321,8 +321,8 @@ Partial Public Class frmImport
                                 'supprime le code EAN existant l'article
                                 'on change le debut du code EAN par 666666 pour montrer qu'il a été remplacé
                                 Try
-                                    myTSINS.ChangeParamValue("idArt", idArt, False)
-                                    myTSINS.ChangeParamValue("codeEAN", BuildEAN(idArt, "666666"), False)
+                                    myTSINS.ChangeParamValue("id", idArt, False)
+                                    myTSINS.ChangeParamValue("code", BuildEAN(idArt, "666666"), False)
                                     myTSINS.Exec()
                                 Catch ex As Exception
                                     errString.AppendFormat("La ligne {0} contient un code EAN déjà existant dans la base et qui n'a pas pu être remplacé: {1}" & vbNewLine, lineNum, EANStr)

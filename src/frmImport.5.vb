@@ -101,9 +101,9 @@ Partial Public Class frmImport
                     i2 = CInt(dv(i)("id"))
                     tailLongHash(CStr(dv(i)("nom"))) = i2
                 Next
-                ' With the no-size option, tailId takes the id of the last Taille row the loop
-                ' visited. If the view is empty, i2 keeps its default of 0.
-                If chkNoTail.Checked Then tailId = i2
+                ' With the no-size option, tailId takes the id of the default size (cut as
+                ' FillStructure cuts it).
+                If chkNoTail.Checked Then tailId = CInt(tailLongHash(Strings.Left(tbTailDef.Text.Trim, maxTailLongLength)))
 
                 SetStatus("Sauvegarde des couleurs", coulHash.Count)
                 dv.TableName = "Couleur"
@@ -122,9 +122,8 @@ Partial Public Class frmImport
                     i3 = CInt(dv(i)("id"))
                     coulHash(CStr(dv(i)("nom"))) = i3
                 Next
-                ' With the no-colour option, coulId takes the id of the last Couleur row the loop
-                ' visited. If the view is empty, i3 keeps its default of 0.
-                If chkNoCoul.Checked Then coulId = i3
+                ' With the no-colour option, coulId takes the id of the default colour.
+                If chkNoCoul.Checked Then coulId = CInt(coulHash(Strings.Left(tbCoulDef.Text.Trim, 25)))
 
                 '*******************************************************************
                 ' PHASE 2 : Sauvegarde des categories d'articles
@@ -395,6 +394,7 @@ Partial Public Class frmImport
                 End If
                 
                 If chkNoArt.Checked Then
+                    newCx.CommitTransaction()
                     HideStatus() ' On met ca là pour avoir moins de latence si on evite de creer un article
                     MessageBox.Show(modifCount & " modèles ont été importés.", "Import réussi", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Exit Sub
