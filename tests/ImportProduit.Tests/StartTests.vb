@@ -4,6 +4,7 @@ Imports ImportProduit.My
 Public Class StartTests
     <Fact>
     Public Sub StartShowsTheSavedSettingsAndTheFileOfTheCommandLine()
+        FreshSettings()
         MySettings.Default.DBServer = "127.0.0.1,1"
         MySettings.Default.ItemSeparator = "|"
         MySettings.Default.ModelPos = "3"

@@ -1,0 +1,47 @@
+Imports System.Data.SqlClient
+Imports ImportProduit.My
+
+' The tests share the program's settings and its windows: they run one after another.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The settings and database of a test: the default settings, the SQL Server stand-in that the
+''' test command started (IMPORTPRODUIT_TEST_SERVER) and a database of the test's own, made fresh
+''' by the stand-in at the first connection.
+''' </summary>
+Public Module TestEnv
+    Public ReadOnly Property Server As String = Environment.GetEnvironmentVariable("IMPORTPRODUIT_TEST_SERVER")
+
+    Public Sub FreshSettings()
+        MySettings.Default.Reset()
+        MySettings.Default.DBServer = Server
+        MySettings.Default.DBName = "T" & Guid.NewGuid().ToString("N")
+    End Sub
+
+    Public Function ConnectionString() As String
+        Return String.Format("Data Source={0};Initial Catalog={1};User ID=admin;Password=x", MySettings.Default.DBServer, MySettings.Default.DBName)
+    End Function
+
+    ''' <summary>Runs a query on the test's database and gives its rows, each as its values joined by "|".</summary>
+    Public Function Query(ByVal sql As String) As List(Of String)
+        Dim rows As New List(Of String)
+        Using cx As New SqlConnection(ConnectionString()), cmd As New SqlCommand(sql, cx)
+            cx.Open()
+            Using reader As SqlDataReader = cmd.ExecuteReader()
+                While reader.Read()
+                    Dim values(reader.FieldCount - 1) As Object
+                    reader.GetValues(values)
+                    rows.Add(String.Join("|", values))
+                End While
+            End Using
+        End Using
+        Return rows
+    End Function
+
+    ''' <summary>Writes a file of the test's own and gives its path.</summary>
+    Public Function WriteFile(ByVal ParamArray lines() As String) As String
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "import" & Guid.NewGuid().ToString("N") & ".txt")
+        IO.File.WriteAllLines(path, lines)
+        Return path
+    End Function
+End Module
