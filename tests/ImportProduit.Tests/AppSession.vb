@@ -21,8 +21,7 @@ Public NotInheritable Class AppSession
         uiThread.SetApartmentState(ApartmentState.STA)
         uiThread.IsBackground = True
         uiThread.Start()
-        Form = WaitFor(Function() Application.OpenForms.OfType(Of frmImport).FirstOrDefault(Function(f) f.Visible))
-        Read(Function() Form.Visible)
+        Form = WaitFor(Function() Read(Function() Application.OpenForms.OfType(Of frmImport).FirstOrDefault(Function(f) f.Visible)))
     End Sub
 
     ''' <summary>
@@ -47,11 +46,7 @@ Public NotInheritable Class AppSession
         Dim limit As Date = Date.Now.AddSeconds(seconds)
         Do
             Dim found As T = Nothing
-            Try
-                found = find()
-            Catch ex As InvalidOperationException
-                ' The form list changed while it was read: look again.
-            End Try
+            found = find()
             If found IsNot Nothing Then
                 Return found
             End If
@@ -92,9 +87,12 @@ Public NotInheritable Class AppSession
              End Function)
     End Sub
 
-    ''' <summary>Clicks without waiting: the click may open a modal dialog.</summary>
+    ''' <summary>
+    ''' Clicks without waiting: the click may open a modal dialog. It is posted out of the timer's
+    ''' tick, since Mono's timer does not tick again until its handler returns.
+    ''' </summary>
     Public Sub Click(ByVal button As Button)
-        work.Enqueue(AddressOf button.PerformClick)
+        work.Enqueue(Sub() button.BeginInvoke(New Action(AddressOf button.PerformClick)))
     End Sub
 
     ''' <summary>
@@ -102,8 +100,8 @@ Public NotInheritable Class AppSession
     ''' title and text.
     ''' </summary>
     Public Function Answer(Optional ByVal result As DialogResult = DialogResult.OK) As String
-        Dim dialog As Form = WaitFor(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(
-            Function(f) f.Visible AndAlso (TypeOf f Is frmErrorList OrElse f.GetType().Name = "MessageBoxForm")))
+        Dim dialog As Form = WaitFor(Function() Read(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(
+            Function(f) f.Visible AndAlso (TypeOf f Is frmErrorList OrElse f.GetType().Name = "MessageBoxForm"))))
         Return Read(Function()
                         Dim text As String = dialog.Text & ": " & DialogText(dialog)
                         dialog.DialogResult = result
