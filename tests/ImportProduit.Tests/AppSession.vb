@@ -109,6 +109,13 @@ Public NotInheritable Class AppSession
                     End Function)
     End Function
 
+    ''' <summary>Clicks Start, accepts the preview and gives the next message.</summary>
+    Public Function Import() As String
+        Click(Form.btStart)
+        Assert.StartsWith("Validation des positions: Voici les valeurs", Answer())
+        Return Answer()
+    End Function
+
     Private Shared Function DialogText(ByVal dialog As Form) As String
         If TypeOf dialog Is frmErrorList Then
             Return CType(dialog, frmErrorList).lblDesc.Text & vbLf & CType(dialog, frmErrorList).tbError.Text

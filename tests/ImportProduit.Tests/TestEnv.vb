@@ -18,6 +18,18 @@ Public Module TestEnv
         MySettings.Default.DBName = "T" & Guid.NewGuid().ToString("N")
     End Sub
 
+    ''' <summary>
+    ''' Fresh settings for a file whose columns are model, category, sub-category, supplier,
+    ''' criteria, EAN, colour, size, purchase price and sale price.
+    ''' </summary>
+    Public Sub TenColumnSettings()
+        FreshSettings()
+        With MySettings.Default
+            .ModelPos = "1" : .CategPos = "2" : .SousCategPos = "3" : .FournPos = "4" : .CritPos = "5"
+            .EANPos = "6" : .CouleurPos = "7" : .TaillePos = "8" : .PAPos = "9" : .PVPos = "10"
+        End With
+    End Sub
+
     Public Function ConnectionString() As String
         Return String.Format("Data Source={0};Initial Catalog={1};User ID=admin;Password=x", MySettings.Default.DBServer, MySettings.Default.DBName)
     End Function
