@@ -173,8 +173,6 @@ Partial Class Session
                         EnvChange(8, BitConverter.GetBytes(tran), {})
                     End If
                 End If
-            Case 9                                                              ' TM_SAVE_XACT
-                Exec("SAVEPOINT """ & r.Str(r.B()).Replace("""", """""") & """")
         End Select
         Done(&HFD, 0, 0, 0)
     End Sub

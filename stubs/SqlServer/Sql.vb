@@ -118,9 +118,8 @@ Partial Class Session
         If tok = &HFD AndAlso last >= 0 Then o.GetBuffer()(CInt(last)) = o.GetBuffer()(CInt(last)) And &HFE  ' no DONE_MORE on the last
     End Sub
 
-    ''' <summary>Splits a batch into statements and turns the T-SQL that SQLite lacks into SQLite.</summary>
+    ''' <summary>Splits a batch into statements and turns SCOPE_IDENTITY() into last_insert_rowid().</summary>
     Shared Function SplitSql(sql As String) As List(Of String)
-        sql = Regex.Replace(sql, "\[?\bdbo\]?\.(?=[\[\w])", "", RX)
         Dim res As New List(Of String), sb As New StringBuilder
         For Each m As Match In Regex.Matches(sql, "'(?:[^']|'')*'|""(?:[^""]|"""")*""|\[[^\]]*\]|--[^\n]*|/\*.*?\*/|;|[^'""\[;/-]+|.", RX)
             Dim t = m.Value
@@ -128,23 +127,15 @@ Partial Class Session
                 res.Add(sb.ToString()) : sb.Clear()
             ElseIf t.StartsWith("--") OrElse t.StartsWith("/*") Then
                 sb.Append(" "c)
-            ElseIf t(0) = "'"c Then
-                ' N'...' literals: SQLite has no N prefix.
-                If Regex.IsMatch(sb.ToString(), "(^|[^\w@#$])N$", RX) Then sb.Length -= 1
-                sb.Append(t)
-            ElseIf t(0) = """"c OrElse t(0) = "["c Then
+            ElseIf t(0) = "'"c OrElse t(0) = """"c OrElse t(0) = "["c Then
                 sb.Append(t)
             Else
-                t = Regex.Replace(t, "\bSCOPE_IDENTITY\s*\(\s*\)|@@IDENTITY\b", "last_insert_rowid()", RX)
-                t = Regex.Replace(t, "\bISNULL\s*\(", "IFNULL(", RX)
-                t = Regex.Replace(t, "\bGETDATE\s*\(\s*\)", "datetime('now','localtime')", RX)
+                t = Regex.Replace(t, "\bSCOPE_IDENTITY\s*\(\s*\)", "last_insert_rowid()", RX)
                 sb.Append(t)
             End If
         Next
         res.Add(sb.ToString())
-        ' SET options (NOCOUNT, ...) are no-ops; SELECT TOP n becomes LIMIT n.
-        Return res.Where(Function(s) s.Trim() <> "" AndAlso Not Regex.IsMatch(s, "^\s*SET\s+[^@\s]", RX)).
-            Select(Function(s) Regex.Replace(s, "^(\s*SELECT\s+(?:DISTINCT\s+)?)TOP\s*\(?\s*(\d+)\s*\)?(.*)$", "$1$3 LIMIT $2", RX)).ToList()
+        Return res.Where(Function(s) s.Trim() <> "").ToList()
     End Function
 
     Sub Rpc(r As R)
@@ -239,7 +230,6 @@ Partial Class Session
             Dim m = Regex.Match(msg, "^SQLite Error \d+: '(.*)'\.?$", RX)
             If m.Success Then msg = m.Groups(1).Value
             m = Regex.Match(msg, "^UNIQUE constraint failed: (\w+)\.(.*)$", RX)
-            Dim m2 = Regex.Match(msg, "^no such (table|column): (.*)$", RX)
             If m.Success Then
                 Dim table = m.Groups(1).Value, cols = m.Groups(2).Value.Split(", ").Select(Function(x) x.Substring(x.IndexOf("."c) + 1)).ToArray()
                 Dim v As Object = Nothing
@@ -257,9 +247,6 @@ Partial Class Session
                     num = 2601
                     msg = "Cannot insert duplicate key row in object 'dbo." & table & "' with unique index '" & idx & "'. The duplicate key value is (" & vals & ")."
                 End If
-            ElseIf m2.Success Then
-                num = If(m2.Groups(1).Value = "table", 208, 207)
-                msg = If(num = 208, "Invalid object name '", "Invalid column name '") & m2.Groups(2).Value & "'."
             End If
         End If
         Dim e As New W
