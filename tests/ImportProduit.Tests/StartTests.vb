@@ -15,4 +15,16 @@ Public Class StartTests
             Assert.False(app.Read(Function() app.Form.btStart.Enabled))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub HelpOpensTheHelpFileBesideTheProgram()
+        FreshSettings()
+        Dim help As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(frmImport).Assembly.Location), "ImportProduit.chm")
+        Assert.Equal("ITSF", System.Text.Encoding.ASCII.GetString(IO.File.ReadAllBytes(help), 0, 4))
+        Using app As New AppSession()
+            app.Run(Sub() app.Form.btHelp.PerformClick())
+            app.Run(Sub() app.Form.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(app.Form, {New KeyEventArgs(Keys.F1)}))
+            Assert.True(app.Read(Function() app.Form.Visible))
+        End Using
+    End Sub
 End Class
