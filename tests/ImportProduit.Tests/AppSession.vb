@@ -39,6 +39,9 @@ Public NotInheritable Class AppSession
                                   End While
                               End Sub
         pump.Start()
+        ' The settings tie their save at exit to the My.Application of the thread that reads them
+        ' first, here the test's: let the program's thread tie it to its own, as in use.
+        GetType(Global.ImportProduit.My.MySettings).GetField("addedHandler", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, False)
         GetType(frmImport).Assembly.EntryPoint.Invoke(Nothing, New Object() {args})
     End Sub
 
@@ -123,10 +126,19 @@ Public NotInheritable Class AppSession
         Return CStr(dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog))
     End Function
 
+    ''' <summary>Closes the dialogs that a failed test left open, then the window.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        If uiThread.IsAlive Then
-            work.Enqueue(AddressOf Form.Close)
-            uiThread.Join(30000)
-        End If
+        Dim limit As Date = Date.Now.AddSeconds(30)
+        While uiThread.IsAlive AndAlso Date.Now < limit
+            work.Enqueue(Sub()
+                             Dim dialog As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal)
+                             If dialog IsNot Nothing Then
+                                 dialog.DialogResult = DialogResult.Cancel
+                             Else
+                                 Form.BeginInvoke(New Action(AddressOf Form.Close))
+                             End If
+                         End Sub)
+            uiThread.Join(1000)
+        End While
     End Sub
 End Class
