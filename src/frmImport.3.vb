@@ -212,7 +212,7 @@ Pass1Next:
 
                     ' A zero price is only a warning, and is not reported at all when the matching
                     ' checkbox allows it.
-                    If GetDouble(currentFields(orderPA)) = 0 And Not chkAllowPrixAchat0.Checked Then
+                    If IsPrice(currentFields(orderPA)) AndAlso GetDouble(currentFields(orderPA)) = 0 And Not chkAllowPrixAchat0.Checked Then
                         warningLog.AppendFormat("La ligne {0} contient un prix d'achat à 0{1}", currentLineNumber, vbCrLf)
                     End If
                 End If
@@ -220,7 +220,7 @@ Pass1Next:
                 If Not (chkNoPAM.Checked Or orderPAM = -1) Then
                     If Not IsPrice(currentFields(orderPAM)) Then errorLog.AppendFormat("La ligne {0} contient un prix d'achat moyen invalide{1}", currentLineNumber, vbCrLf)
 
-                    If GetDouble(currentFields(orderPAM)) = 0 And Not chkAllowPrixAchatMoyen0.Checked Then
+                    If IsPrice(currentFields(orderPAM)) AndAlso GetDouble(currentFields(orderPAM)) = 0 And Not chkAllowPrixAchatMoyen0.Checked Then
                         warningLog.AppendFormat("La ligne {0} contient un prix d'achat moyen à 0{1}", currentLineNumber, vbCrLf)
                     End If
                 End If
@@ -228,7 +228,7 @@ Pass1Next:
                 If Not (chkNoPV.Checked Or orderPV = -1) Then
                     If Not IsPrice(currentFields(orderPV)) Then errorLog.AppendFormat("La ligne {0} contient un prix de vente invalide{1}", currentLineNumber, vbCrLf)
 
-                    If GetDouble(currentFields(orderPV)) = 0 And Not chkAllowPrixVente0.Checked Then
+                    If IsPrice(currentFields(orderPV)) AndAlso GetDouble(currentFields(orderPV)) = 0 And Not chkAllowPrixVente0.Checked Then
                         warningLog.AppendFormat("La ligne {0} contient un prix de vente à 0{1}", currentLineNumber, vbCrLf)
                     End If
                 End If

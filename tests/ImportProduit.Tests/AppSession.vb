@@ -33,10 +33,12 @@ Public NotInheritable Class AppSession
         GetType(Microsoft.VisualBasic.ApplicationServices.ConsoleApplicationBase).GetField("arguments", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Global.ImportProduit.My.MyProject.Application, Array.AsReadOnly(args))
         Dim pump As New System.Windows.Forms.Timer With {.Interval = 20}
         AddHandler pump.Tick, Sub()
+                                  ' One action a tick: after an answer, the next one runs once the dialog's
+                                  ' modal loop has ended.
                                   Dim action As Action = Nothing
-                                  While work.TryDequeue(action)
+                                  If work.TryDequeue(action) Then
                                       action()
-                                  End While
+                                  End If
                               End Sub
         pump.Start()
         ' The settings tie their save at exit to the My.Application of the thread that reads them
@@ -105,11 +107,13 @@ Public NotInheritable Class AppSession
     Public Function Answer(Optional ByVal result As DialogResult = DialogResult.OK) As String
         Dim dialog As Form = WaitFor(Function() Read(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(
             Function(f) f.Visible AndAlso (TypeOf f Is frmErrorList OrElse f.GetType().Name = "MessageBoxForm"))))
-        Return Read(Function()
-                        Dim text As String = dialog.Text & ": " & DialogText(dialog)
-                        dialog.DialogResult = result
-                        Return text
-                    End Function)
+        Dim text As String = Read(Function()
+                                      Dim shown As String = dialog.Text & ": " & DialogText(dialog)
+                                      dialog.DialogResult = result
+                                      Return shown
+                                  End Function)
+        WaitFor(Function() If(Read(Function() dialog.Visible), Nothing, dialog))
+        Return text
     End Function
 
     ''' <summary>Clicks Start, accepts the preview and gives the next message.</summary>
@@ -131,10 +135,12 @@ Public NotInheritable Class AppSession
         Dim limit As Date = Date.Now.AddSeconds(30)
         While uiThread.IsAlive AndAlso Date.Now < limit
             work.Enqueue(Sub()
-                             Dim dialog As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal)
+                             ' A window closed while a dialog is still in its modal loop, even one already
+                             ' answered, would make the application framework take that dialog as its main form.
+                             Dim dialog As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f IsNot Form)
                              If dialog IsNot Nothing Then
-                                 dialog.DialogResult = DialogResult.Cancel
-                             Else
+                                 If dialog.Modal Then dialog.DialogResult = DialogResult.Cancel
+                             ElseIf Form.IsHandleCreated Then
                                  Form.BeginInvoke(New Action(AddressOf Form.Close))
                              End If
                          End Sub)
