@@ -11,10 +11,9 @@ Public Class ImportTests
             Assert.Equal("Import réussi: 3 articles ont été importés.", app.Import())
         End Using
         Assert.Equal({"2|MAGASIN", "1|FOURN A", "1|FOURN B"}, Query("SELECT type, raison_sociale FROM FournMag ORDER BY id"))
-        Assert.Equal({"ROBE1|ETE|ROBES|FOURN A|COTON,LONG", "PULL2|HIVER|PULLS|FOURN B|LAINE"},
-                     Query("SELECT m.nom, s.nom, c.nom, f.raison_sociale, (SELECT group_concat(k.nom) FROM Mod_Crit mc JOIN Critere k ON k.id = mc.idCrit WHERE mc.idMod = m.id) FROM Model m JOIN SousCategorie s ON s.id = m.idSCat JOIN Categorie c ON c.id = s.idcat JOIN FournMag f ON f.id = m.idFourn ORDER BY m.id"))
+        Assert.Equal({"PULL2|HIVER|PULLS|FOURN B|LAINE", "ROBE1|ETE|ROBES|FOURN A|COTON,LONG"}, Query(ModelsWithCriteria))
         Assert.Equal({"ROBE1|4006381333931|ROUGE|S|10.00|25.00", "ROBE1|4006381333948|ROUGE|M|10.00|25.00", "PULL2|4006381333955|BLEU|L|20.50|49.90"},
-                     Query("SELECT m.nom, a.codeB, c.nom, t.nom, a.dernierPA, a.pv FROM Article a JOIN Model m ON m.id = a.idMod JOIN Couleur c ON c.id = a.idCoul JOIN Taille t ON t.id = a.idTail ORDER BY a.codeB"))
+                     Query(Articles))
         Assert.Equal({"GA_PULLS|BLEU", "GA_ROBES|ROUGE"}, Query("SELECT g.nom, c.nom FROM Gam_Coul gc JOIN Gamme g ON g.id = gc.idGam JOIN Couleur c ON c.id = gc.idCoul ORDER BY g.nom"))
         Assert.Equal({"GR_PULLS|L", "GR_ROBES|M", "GR_ROBES|S"}, Query("SELECT g.nom, t.nom FROM Gri_Tail gt JOIN Grille g ON g.id = gt.idGri JOIN Taille t ON t.id = gt.idTail ORDER BY g.nom, t.nom"))
         Assert.Equal({"GR_PULLS|1", "GR_ROBES|1,2"}, Query("SELECT g.nom, group_concat(gt.rang) FROM Gri_Tail gt JOIN Grille g ON g.id = gt.idGri GROUP BY g.nom ORDER BY g.nom"))

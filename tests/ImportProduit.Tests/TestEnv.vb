@@ -10,6 +10,10 @@ Imports ImportProduit.My
 ''' by the stand-in at the first connection.
 ''' </summary>
 Public Module TestEnv
+    ''' <summary>The models with their sub-category, category, supplier and criteria; the articles.</summary>
+    Public Const ModelsWithCriteria As String = "SELECT m.nom, s.nom, c.nom, f.raison_sociale, (SELECT group_concat(k.nom) FROM Mod_Crit mc JOIN Critere k ON k.id = mc.idCrit WHERE mc.idMod = m.id) FROM Model m JOIN SousCategorie s ON s.id = m.idSCat JOIN Categorie c ON c.id = s.idcat JOIN FournMag f ON f.id = m.idFourn ORDER BY m.nom"
+    Public Const Articles As String = "SELECT m.nom, a.codeB, c.nom, t.nom, a.dernierPA, a.pv FROM Article a JOIN Model m ON m.id = a.idMod JOIN Couleur c ON c.id = a.idCoul JOIN Taille t ON t.id = a.idTail ORDER BY a.codeB"
+
     Public ReadOnly Property Server As String = Environment.GetEnvironmentVariable("IMPORTPRODUIT_TEST_SERVER")
 
     Public Sub FreshSettings()
