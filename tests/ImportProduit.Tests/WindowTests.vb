@@ -23,14 +23,15 @@ Public Class WindowTests
     <Fact>
     Public Sub QuitterClosesTheWindowAndSavesTheSettings()
         FreshSettings()
-        MySettings.Default.Save()
-        Assert.Equal(";", New MySettings().ItemSeparator)
         Using app As New AppSession()
-            app.Run(Sub() app.Form.tbItemSep.Text = "#")
+            app.Run(Sub() app.Form.chkConvertUpper.Checked = True)
             app.Click(app.Form.btExit)
             AppSession.WaitFor(Function() If(app.Form.IsDisposed OrElse Not app.Form.Visible, app.Form, Nothing), 20)
         End Using
-        Assert.Equal("#", New MySettings().ItemSeparator)
+        ' The next start reads them back: the settings only read by the window keep their values.
+        Dim saved As New MySettings()
+        Assert.Equal({";", "|", Server}, {saved.ItemSeparator, saved.CritSeparator, saved.DBServer})
+        Assert.Equal({True, True, False}, {saved.ConvertToUpper, saved.NoLong, saved.AutoPV})
     End Sub
 
     <Fact>
