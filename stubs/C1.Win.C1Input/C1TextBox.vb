@@ -81,7 +81,7 @@ Public Class C1TextBox
             End Try
         End Get
         Set(ByVal value As Object)
-            If value Is Nothing OrElse value Is DBNull.Value Then
+            If value Is Nothing OrElse value Is DBNull.Value OrElse value.Equals("") Then
                 Text = ""
                 Return
             End If
@@ -100,6 +100,21 @@ Public Class C1TextBox
         End If
         Return Convert.ChangeType(v, DataType, CultureInfo.CurrentCulture)
     End Function
+
+    Public Sub New()
+        AddHandler DataBindings.CollectionChanged, Sub(sender, e) If e.Action = CollectionChangeAction.Add Then AddHandler CType(e.Element, Binding).Parse, AddressOf ParseValue
+    End Sub
+
+    ''' <summary>
+    ''' An empty box, or a text that does not convert, gives DBNull: the binding hands Nothing to a
+    ''' data source of a reference type and leaves one of a value type as it is, instead of failing.
+    ''' </summary>
+    Private Sub ParseValue(ByVal sender As Object, ByVal e As ConvertEventArgs)
+        If e.Value Is DBNull.Value Then
+            Dim b As Binding = CType(sender, Binding)
+            e.Value = If(e.DesiredType.IsValueType, TypeDescriptor.GetProperties(b.DataSource)(b.BindingMemberInfo.BindingField).GetValue(b.DataSource), Nothing)
+        End If
+    End Sub
 
     Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
         MyBase.OnTextChanged(e)

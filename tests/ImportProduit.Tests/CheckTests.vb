@@ -56,4 +56,23 @@ Public Class CheckTests
             Assert.Equal(3.5D, New MySettings().MargePA)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub EmptiedBoxesAreAcceptedAndTheMissingPositionIsReported()
+        FreshSettings()
+        MySettings.Default.NoPV = True
+        MySettings.Default.AutoPV = True
+        ' As saved by a run that ended with that box empty.
+        MySettings.Default.TaillePos = ""
+        Using app As New AppSession("-f", WriteFile("a;b"))
+            app.Run(Sub()
+                        app.Form.tbCoulPos.Text = ""
+                        app.Form.tbMarge.Text = ""
+                        app.Form.tbModelPos.Text = ""
+                    End Sub)
+            Assert.True(app.Read(Function() app.Form.ValidateChildren()))
+            app.Click(app.Form.btCheckAndSave)
+            Assert.Equal("Erreur de saisie: Vous devez définir la position de tous les éléments marqués comme présents.", app.Answer())
+        End Using
+    End Sub
 End Class
