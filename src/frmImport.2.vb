@@ -255,8 +255,8 @@ Partial Public Class frmImport
         builder.DataSource = My.Settings.DBServer
         builder.InitialCatalog = My.Settings.DBName
         builder.IntegratedSecurity = False
-        builder.UserID = "admin"
-        builder.Password = "YOUR_SQL_PASSWORD"
+        builder.UserID = My.Settings.DBUser
+        builder.Password = My.Settings.DBPassword
         builder.ConnectTimeout = maxTailLongLength
         Return builder.ConnectionString
     End Function
