@@ -58,6 +58,9 @@ Public Class ucArrondi
     ''' </summary>
     Public Function ComputeArrondiValue(ByVal val As Double, ByVal _type As TypeArrondi, ByVal _sens As SensArrondi, ByVal _unite As Integer) As Double
         Dim dec As Double
+        ' The amount is taken to 15 significant digits first, so that a product such as 0.8 * 1.5,
+        ' which comes out just above 1.2, is rounded as the 1.2 it stands for.
+        val = CDec(val)
         Select Case _type
             Case TypeArrondi.None
                 Return Math.Round(val, 2)

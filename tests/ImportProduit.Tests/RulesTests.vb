@@ -10,6 +10,7 @@ Public Class RulesTests
                 {12.6, TypeArrondi.Demi, SensArrondi.Inferieur, 0, 12.5}, {12.49, TypeArrondi.Demi, SensArrondi.Inferieur, 0, 12.0},
                 {12.01, TypeArrondi.Demi, SensArrondi.Superieur, 0, 12.5}, {12.51, TypeArrondi.Demi, SensArrondi.Superieur, 0, 13.0}, {12.0, TypeArrondi.Demi, SensArrondi.Superieur, 0, 12.0},
                 {12.34, TypeArrondi.Dixieme, SensArrondi.Proche, 0, 12.3}, {12.39, TypeArrondi.Dixieme, SensArrondi.Inferieur, 0, 12.3}, {12.31, TypeArrondi.Dixieme, SensArrondi.Superieur, 0, 12.4},
+                {0.8 * 1.5, TypeArrondi.Dixieme, SensArrondi.Superieur, 0, 1.2}, {1.4 * 1.5, TypeArrondi.Dixieme, SensArrondi.Inferieur, 0, 2.1},
                 {12.6, TypeArrondi.Euro, SensArrondi.Proche, 0, 13.0}, {12.9, TypeArrondi.Euro, SensArrondi.Inferieur, 0, 12.0}, {12.1, TypeArrondi.Euro, SensArrondi.Superieur, 0, 13.0},
                 {47.0, TypeArrondi.Unite, SensArrondi.Proche, 9, 49.0}, {47.0, TypeArrondi.Unite, SensArrondi.Inferieur, 9, 39.0}, {41.0, TypeArrondi.Unite, SensArrondi.Superieur, 9, 49.0},
                 {22.0, TypeArrondi.EuroZeroCinq, SensArrondi.Proche, 0, 20.0}, {23.0, TypeArrondi.EuroZeroCinq, SensArrondi.Proche, 0, 25.0}, {28.0, TypeArrondi.EuroZeroCinq, SensArrondi.Proche, 0, 30.0},
