@@ -183,12 +183,12 @@ Public Class cProcExec
         Dim param As SqlParameter
 
         ' Line format: procedure name, then each parameter value in collection order, each
-        ' followed by the separator. DBNull is written as the marker "{System.DBNull}".
+        ' followed by the separator. DBNull or no value is written as the marker "{System.DBNull}".
         Dim writeStr As String = sqlCommand.CommandText & procParamSep
 
         'ok let's go 
         For Each param In sqlCommand.Parameters
-            If param.Value Is DBNull.Value Then
+            If param.Value Is DBNull.Value OrElse param.Value Is Nothing Then
                 writeStr = writeStr & "{System.DBNull}" & procParamSep
             Else
                 writeStr = writeStr & param.Value.ToString & procParamSep
