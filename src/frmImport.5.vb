@@ -576,7 +576,7 @@ Partial Public Class frmImport
 
                 ' The gam_coul and gri_tail links added during the article loop are saved here,
                 ' still inside the transaction.
-                If orderCoul <> -1 Or orderTail <> -1 Then DSPhase4.Update()
+                If orderCoul <> -1 Or orderTail <> -1 Or orderLong <> -1 Then DSPhase4.Update()
 
                 If hashEANChanges.Count <> 0 Then
                     Dim sb As New Text.StringBuilder()

@@ -40,22 +40,23 @@ Public Class OptionsTests
         With MySettings.Default
             .NoCoul = True : .NoTaille = True : .NoFourn = True : .NoSCat = True
             .DefCoul = "NOIR" : .DefTail = "TU" : .DefFourn = "fourn x" : .DefSCat = "TOUT"
-            .NoObs = False
-            .ModelPos = "1" : .CategPos = "2" : .CritPos = "3" : .EANPos = "4" : .PAPos = "5" : .PVPos = "6" : .ObsPos = "7"
+            .NoObs = False : .NoLong = False
+            .ModelPos = "1" : .CategPos = "2" : .CritPos = "3" : .EANPos = "4" : .PAPos = "5" : .PVPos = "6" : .ObsPos = "7" : .LongPos = "8"
         End With
         Query("INSERT INTO Taille (nom) VALUES ('S'), ('TU'), ('XL')")
         Query("INSERT INTO Couleur (nom) VALUES ('ROUGE'), ('NOIR'), ('BLEU')")
-        Dim file As String = WriteFile("ROBE1;ROBES;COTON;4006381333931;10,00;25,00;Nouveau modèle",
-                                       "PULL2;PULLS;LAINE;4006381333948;20,00;40,00;Hiver")
+        Dim file As String = WriteFile("ROBE1;ROBES;COTON;4006381333931;10,00;25,00;Nouveau modèle;38",
+                                       "PULL2;PULLS;LAINE;4006381333948;20,00;40,00;Hiver;42")
         Using app As New AppSession("-f", file)
             Assert.Equal("Import réussi: 2 articles ont été importés.", app.Import())
         End Using
         Assert.Equal({"PULL2|TOUT|PULLS|FOURN X|LAINE", "ROBE1|TOUT|ROBES|FOURN X|COTON"}, Query(ModelsWithCriteria))
         Assert.Equal({"PULL2|Hiver", "ROBE1|Nouveau modèle"}, Query("SELECT nom, observations FROM Model ORDER BY nom"))
-        Assert.Equal({"3|3"}, Query("SELECT count(*), max(id) FROM Taille"))
+        Assert.Equal({"5|5"}, Query("SELECT count(*), max(id) FROM Taille"))
         Assert.Equal({"3|3"}, Query("SELECT count(*), max(id) FROM Couleur"))
         Assert.Equal({"ROBE1|4006381333931|NOIR|TU|10.00|25.00", "PULL2|4006381333948|NOIR|TU|20.00|40.00"}, Query(Articles))
-        Assert.Equal({"GR_PULLS|TU|1", "GR_ROBES|TU|1"}, Query("SELECT g.nom, t.nom, gt.rang FROM Gri_Tail gt JOIN Grille g ON g.id = gt.idGri JOIN Taille t ON t.id = gt.idTail ORDER BY g.nom"))
+        Assert.Equal({"GRL_PULLS|TU|1", "GRL_PULLS|42|2", "GRL_ROBES|TU|1", "GRL_ROBES|38|2", "GR_PULLS|TU|1", "GR_ROBES|TU|1"},
+                     Query("SELECT g.nom, t.nom, gt.rang FROM Gri_Tail gt JOIN Grille g ON g.id = gt.idGri JOIN Taille t ON t.id = gt.idTail ORDER BY g.nom, gt.rang"))
         Assert.Equal({"GA_PULLS|NOIR", "GA_ROBES|NOIR"}, Query("SELECT g.nom, c.nom FROM Gam_Coul gc JOIN Gamme g ON g.id = gc.idGam JOIN Couleur c ON c.id = gc.idCoul ORDER BY g.nom"))
     End Sub
 
