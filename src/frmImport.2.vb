@@ -373,6 +373,8 @@ Partial Public Class frmImport
             sb.AppendLine()
             Try
                 currentLine = fileParser.ReadFields
+                ' A file with no data line gives Nothing, counted as a line of no element.
+                If currentLine Is Nothing Then currentLine = New String() {}
             Catch ex As FileIO.MalformedLineException
                 MessageBox.Show(String.Format("Erreur de format : {0}" & vbCrLf, ex.Message), "Validation des positions")
                 Return False

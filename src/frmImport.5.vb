@@ -404,7 +404,7 @@ Partial Public Class frmImport
                 ' From here on, the counter counts added articles instead of added models.
                 modifCount = 0
                 
-                Using cpExec As New cProcExec("AddArticle", newCx.DbConnection, newCx.DbTransaction)
+                Using cpExec As New cProcExec("AddArticle", newCx.DbConnection, newCx.DbTransaction), cpEAN As New cProcExec("UpdateEAN", newCx.DbConnection, newCx.DbTransaction)
                     cpExec.AddParam("idArt", 0L, ParameterDirection.Input)
                     cpExec.AddParam("idMod", 0, ParameterDirection.Input)
                     cpExec.AddParam("idCoul", 0, ParameterDirection.Input)
@@ -418,7 +418,6 @@ Partial Public Class frmImport
                     cpExec.AddParam("pam", -1D, ParameterDirection.Input)
                     cpExec.AddParam("id", 0L, ParameterDirection.InputOutput)
 
-                    Dim cpEAN As New cProcExec("UpdateEAN", newCx.DbConnection, newCx.DbTransaction)
                     cpEAN.AddParam("id", 0L, ParameterDirection.Input)
                     cpEAN.AddParam("code", "", 15, ParameterDirection.Input)
 
