@@ -39,7 +39,7 @@ Partial Public Class frmImport
         modNameHash = New Hashtable
 
         SetStatus("Vérification des données. Phase 2")
-        If orderFourn = -1 Then
+        If orderFourn = NOTPRESENT Then
             If nomFourn.Length > maxFournLength Then
                 If chkCutToMaxLength.Checked Then
                     nomFourn = nomFourn.Substring(0, maxFournLength)
@@ -53,17 +53,17 @@ Partial Public Class frmImport
             ' hold this default.
             fournHash.Add(nomFourn, 0)
         End If
-        If orderCoul = -1 Then
-            If nomCol.Length > 25 Then
+        If orderCoul = NOTPRESENT Then
+            If nomCol.Length > maxCoulLength Then
                 If chkCutToMaxLength.Checked Then
-                    nomCol = nomCol.Substring(0, 25)
+                    nomCol = nomCol.Substring(0, maxCoulLength)
                 Else
-                    errString.AppendFormat("AVERTISSEMENT: Le nom de la couleur ({0}) a une taille qui est supérieure au maximum {1}" & vbNewLine, nomCol, 25)
+                    errString.AppendFormat("AVERTISSEMENT: Le nom de la couleur ({0}) a une taille qui est supérieure au maximum {1}" & vbNewLine, nomCol, maxCoulLength)
                 End If
             End If
             coulHash.Add(nomCol, 0)
         End If
-        If orderTail = -1 Then
+        If orderTail = NOTPRESENT Then
             If nomTail.Length > maxTailLongLength Then
                 If chkCutToMaxLength.Checked Then
                     nomTail = nomTail.Substring(0, maxTailLongLength)
@@ -73,12 +73,12 @@ Partial Public Class frmImport
             End If
             tailLongHash.Add(nomTail, 0)
         End If
-        If orderSCat = -1 Then
-            If sCatStr.Length > 50 Then
+        If orderSCat = NOTPRESENT Then
+            If sCatStr.Length > maxSCatLength Then
                 If chkCutToMaxLength.Checked Then
-                    sCatStr = sCatStr.Substring(0, 50)
+                    sCatStr = sCatStr.Substring(0, maxSCatLength)
                 Else
-                    errString.AppendFormat("AVERTISSEMENT: Le nom de la sous catégorie ({0}) a une taille qui est supérieure au maximum {1}" & vbNewLine, sCatStr, 50)
+                    errString.AppendFormat("AVERTISSEMENT: Le nom de la sous catégorie ({0}) a une taille qui est supérieure au maximum {1}" & vbNewLine, sCatStr, maxSCatLength)
                 End If
             End If
             sCatNameHash.Add(sCatStr, 0)
@@ -94,10 +94,10 @@ Partial Public Class frmImport
             myTSExists.AddParam("idArt", 0L, ParameterDirection.InputOutput)
             myTSExists.AddParam("codeEAN", "", 15, ParameterDirection.InputOutput)
             myTSExists.AddParam("nomFourn", "", maxFournLength, ParameterDirection.Output)
-            myTSExists.AddParam("nomMod", "", 25, ParameterDirection.Output)
-            myTSExists.AddParam("nomSCat", "", 50, ParameterDirection.Output)
-            myTSExists.AddParam("nomCat", "", 50, ParameterDirection.Output)
-            myTSExists.AddParam("couleur", "", 25, ParameterDirection.Output)
+            myTSExists.AddParam("nomMod", "", maxModelLength, ParameterDirection.Output)
+            myTSExists.AddParam("nomSCat", "", maxSCatLength, ParameterDirection.Output)
+            myTSExists.AddParam("nomCat", "", maxCatLength, ParameterDirection.Output)
+            myTSExists.AddParam("couleur", "", maxCoulLength, ParameterDirection.Output)
             myTSExists.AddParam("taille", "", maxTailLongLength, ParameterDirection.Output)
             myTSExists.AddParam("longueur", "", maxTailLongLength, ParameterDirection.Output)
 
@@ -133,11 +133,11 @@ Partial Public Class frmImport
                     modNameHash.Add(nomMod, 0)
                 End If
 
-                If nomMod.Length > 25 Then
+                If nomMod.Length > maxModelLength Then
                     If chkCutToMaxLength.Checked Then
-                        nomMod = nomMod.Substring(0, 25)
+                        nomMod = nomMod.Substring(0, maxModelLength)
                     Else
-                        errString.AppendFormat("AVERTISSEMENT: La ligne {0} contient un nom de modèle ({1}) dont la taille est supérieure au maximum {2}" & vbNewLine, lineNum, nomMod, 25)
+                        errString.AppendFormat("AVERTISSEMENT: La ligne {0} contient un nom de modèle ({1}) dont la taille est supérieure au maximum {2}" & vbNewLine, lineNum, nomMod, maxModelLength)
                     End If
                 End If
 
@@ -145,35 +145,35 @@ Partial Public Class frmImport
                 If Not catHash.ContainsKey(catStr) Then
                     catHash.Add(catStr, lineNum)
                 End If
-                If catStr.Length > 50 Then
+                If catStr.Length > maxCatLength Then
                     If chkCutToMaxLength.Checked Then
-                        catStr = catStr.Substring(0, 50)
+                        catStr = catStr.Substring(0, maxCatLength)
                     Else
-                        errString.AppendFormat("AVERTISSEMENT: La ligne {0} contient un nom de catégorie ({1}) dont la taille est supérieure au maximum {2}" & vbNewLine, lineNum, catStr, 50)
+                        errString.AppendFormat("AVERTISSEMENT: La ligne {0} contient un nom de catégorie ({1}) dont la taille est supérieure au maximum {2}" & vbNewLine, lineNum, catStr, maxCatLength)
                     End If
                 End If
-                If orderSCat <> -1 Then
+                If orderSCat <> NOTPRESENT Then
                     sCatStr = fields(orderSCat)
                     If Not sCatNameHash.ContainsKey(sCatStr) Then
                         sCatNameHash.Add(sCatStr, 0)
                     End If
-                    If sCatStr.Length > 50 Then
+                    If sCatStr.Length > maxSCatLength Then
                         If chkCutToMaxLength.Checked Then
-                            sCatStr = sCatStr.Substring(0, 50)
+                            sCatStr = sCatStr.Substring(0, maxSCatLength)
                         Else
-                            errString.AppendFormat("AVERTISSEMENT: La ligne {0} contient un nom de sous catégorie ({1}) dont la taille est supérieure au maximum {2}" & vbNewLine, lineNum, sCatStr, 50)
+                            errString.AppendFormat("AVERTISSEMENT: La ligne {0} contient un nom de sous catégorie ({1}) dont la taille est supérieure au maximum {2}" & vbNewLine, lineNum, sCatStr, maxSCatLength)
                         End If
                     End If
                 End If
 
                 ' The category and sub-category names are taken after any cut. When there is no
                 ' sub-category column, sCatStr keeps the default from the text box.
-                combStr = catStr & "¤" & sCatStr
+                combStr = catStr & FIELD_SEP & sCatStr
                 If Not sCatHash.ContainsKey(combStr) Then
                     sCatHash.Add(combStr, lineNum)
                 End If
 
-                If orderFourn <> -1 Then
+                If orderFourn <> NOTPRESENT Then
                     ' Supplier names are always upper-cased, like the default at the top, whether
                     ' or not ConvertToUpper is set.
                     nomFourn = fields(orderFourn).ToUpper
@@ -188,7 +188,7 @@ Partial Public Class frmImport
                         End If
                     End If
                 End If
-                If orderCoul <> -1 Then
+                If orderCoul <> NOTPRESENT Then
                     nomCol = fields(orderCoul)
                     ' An empty colour falls back to the default box text as it stands.
                     If nomCol.Length = 0 Then
@@ -197,16 +197,16 @@ Partial Public Class frmImport
                     If Not coulHash.ContainsKey(nomCol) Then
                         coulHash.Add(nomCol, lineNum)
                     End If
-                    If nomCol.Length > 25 Then
+                    If nomCol.Length > maxCoulLength Then
                         If chkCutToMaxLength.Checked Then
-                            nomCol = nomCol.Substring(0, 25)
+                            nomCol = nomCol.Substring(0, maxCoulLength)
                         Else
-                            errString.AppendFormat("AVERTISSEMENT: La ligne {0} contient un nom de couleur ({1}) dont la taille est supérieure au maximum {2}" & vbNewLine, lineNum, nomCol, 25)
+                            errString.AppendFormat("AVERTISSEMENT: La ligne {0} contient un nom de couleur ({1}) dont la taille est supérieure au maximum {2}" & vbNewLine, lineNum, nomCol, maxCoulLength)
                         End If
                     End If
                 End If
 
-                If orderTail <> -1 Then
+                If orderTail <> NOTPRESENT Then
                     nomTail = fields(orderTail)
                     If nomTail.Length = 0 Then
                         nomTail = tbTailDef.Text
@@ -222,7 +222,7 @@ Partial Public Class frmImport
                         End If
                     End If
                 End If
-                If orderLong <> -1 Then
+                If orderLong <> NOTPRESENT Then
                     nomLong = fields(orderLong)
                     ' An empty length adds no entry. Sizes and lengths share tailLongHash and the
                     ' same maximum.
@@ -240,7 +240,7 @@ Partial Public Class frmImport
                     End If
                 End If
 
-                If (orderCrit <> -1) Then
+                If (orderCrit <> NOTPRESENT) Then
                     critStr = fields(orderCrit)
                     ' Only the first character of the separator box is used.
                     For Each nomCrit In critStr.Split(CChar(tbCritSep.Text))
@@ -259,12 +259,12 @@ Partial Public Class frmImport
 
                 ' The model key is model, sub-category, category and supplier joined by "¤". Only
                 ' the first line with a given key stores criteria and remarks in DBModHash.
-                modelStr = nomMod & "¤" & sCatStr & "¤" & catStr & "¤" & nomFourn
+                modelStr = nomMod & FIELD_SEP & sCatStr & FIELD_SEP & catStr & FIELD_SEP & nomFourn
 
                 'verifie si le modele n'y est pas deja
                 If Not modelHash.ContainsKey(modelStr) Then
                     modelHash.Add(modelStr, lineNum)
-                    If orderObs = -1 Then
+                    If orderObs = NOTPRESENT Then
                         DBModHash.Add(modelStr, New ModInfo(critStr))
                     Else
                         DBModHash.Add(modelStr, New ModInfo(critStr, fields(orderObs)))
@@ -277,7 +277,7 @@ Partial Public Class frmImport
                     Continue Do
                 End If
 
-                colArray = modelStr & "¤" & nomCol & "¤" & nomTail & "¤" & nomLong
+                colArray = modelStr & FIELD_SEP & nomCol & FIELD_SEP & nomTail & FIELD_SEP & nomLong
 
                 'verifie si l'article est le meme que le precedent, si c'est le cas, met le modele
                 ' dans une liste qui sera traitee plus tard avec une case a cocher pour changer le nom du modele
@@ -286,17 +286,17 @@ Partial Public Class frmImport
                     oldModelStr = nomMod
                     While artHash.ContainsKey(colArray)
                         nomMod &= "£"
-                        modelStr = nomMod & "¤" & sCatStr & "¤" & catStr & "¤" & nomFourn
+                        modelStr = nomMod & FIELD_SEP & sCatStr & FIELD_SEP & catStr & FIELD_SEP & nomFourn
                         If Not modelHash.ContainsKey(modelStr) Then
                             modelHash.Add(modelStr, lineNum)
                             changedModHash.Add(modelStr, oldModelStr)
-                            If orderObs = -1 Then
+                            If orderObs = NOTPRESENT Then
                                 DBModHash.Add(modelStr, New ModInfo(critStr))
                             Else
                                 DBModHash.Add(modelStr, New ModInfo(critStr, fields(orderObs)))
                             End If
                         End If
-                        colArray = modelStr & "¤" & nomCol & "¤" & nomTail & "¤" & nomLong
+                        colArray = modelStr & FIELD_SEP & nomCol & FIELD_SEP & nomTail & FIELD_SEP & nomLong
                     End While
                 End If
 
@@ -304,11 +304,11 @@ Partial Public Class frmImport
                 Dim art As New ArtInfo(lineNum)
                 'le code EAN est analyse en premier pour savoir si l'article existe deja
                 'au lieu d'essayer d'ajouter l'art plusieurs fois inutilement
-                If orderEAN <> -1 Then
+                If orderEAN <> NOTPRESENT Then
                     CheckEAN(fields(orderEAN), EANStr)
                     art.EAN = EANStr
                     ' A value starting with "¤" skips the database lookup.
-                    If Not EANStr.StartsWith("¤") Then
+                    If Not EANStr.StartsWith(autoEANIdentifier) Then
                         ' idArt is reset to -1 before each run so that -1 afterwards means no
                         ' article has this EAN.
                         myTSExists.ChangeParamValue("idArt", -1, False)
@@ -341,20 +341,20 @@ Partial Public Class frmImport
                     End If
                 End If
 
-                If orderArt <> -1 Then
+                If orderArt <> NOTPRESENT Then
                     art.code = CType(fields(orderArt), Int64)
                 End If
                 Try
-                    If orderPA <> -1 Then
+                    If orderPA <> NOTPRESENT Then
                         art.PA = GetDouble(fields(orderPA))
                     End If
-                    If orderPAM <> -1 Then
+                    If orderPAM <> NOTPRESENT Then
                         art.PAM = GetDouble(fields(orderPAM))
                     Else
                         ' -1 marks that the file has no PAM column.
-                        art.PAM = -1
+                        art.PAM = NOTPRESENT
                     End If
-                    If orderPV <> -1 Then
+                    If orderPV <> NOTPRESENT Then
                         art.PV = GetDouble(fields(orderPV))
                     End If
                 Catch ex As Exception
@@ -373,10 +373,10 @@ Partial Public Class frmImport
         ' every line has been seen, so collisions between different long names can be detected.
         If chkCutToMaxLength.Checked Then
             errString.Append(CheckDuplicateAfterCut("fournisseur", fournHash, maxFournLength))
-            errString.Append(CheckDuplicateAfterCut("catégorie", catHash, 50))
-            errString.Append(CheckDuplicateAfterCut("sous catégorie", sCatNameHash, 50))
-            errString.Append(CheckDuplicateAfterCut("modèle", modNameHash, 25))
-            errString.Append(CheckDuplicateAfterCut("couleur", coulHash, 25))
+            errString.Append(CheckDuplicateAfterCut("catégorie", catHash, maxCatLength))
+            errString.Append(CheckDuplicateAfterCut("sous catégorie", sCatNameHash, maxSCatLength))
+            errString.Append(CheckDuplicateAfterCut("modèle", modNameHash, maxModelLength))
+            errString.Append(CheckDuplicateAfterCut("couleur", coulHash, maxCoulLength))
             errString.Append(CheckDuplicateAfterCut("taille ou longueur", tailLongHash, maxTailLongLength))
             errString.Append(CheckDuplicateAfterCut("critère", critHash, maxCritLength))
         End If

@@ -161,7 +161,7 @@ Partial Public Class frmImport
 
 Pass1Next:
 
-                If Not (chkNoArt.Checked Or orderArt = -1) Then
+                If Not (chkNoArt.Checked Or orderArt = NOTPRESENT) Then
                     Try
                         currentRef = CLng(currentFields(orderArt))
                     Catch ex As Exception
@@ -178,11 +178,11 @@ Pass1Next:
                 End If
 
                 ' The EAN is checked only when articles are imported.
-                If Not chkNoArt.Checked And Not orderEAN = -1 Then
+                If Not chkNoArt.Checked And Not orderEAN = NOTPRESENT Then
                     If CheckEAN(currentFields(orderEAN), zeEANCode) Then
                         ' "¤" marks a code accepted only through auto-replace. Such lines are
                         ' never checked for duplicate EANs.
-                        If Not zeEANCode.StartsWith("¤") Then
+                        If Not zeEANCode.StartsWith(autoEANIdentifier) Then
                             ' Duplicates are compared on the raw field, not the completed code. A
                             ' 12-digit code and its 13-digit form are not seen as equal.
                             If allEANCodes.ContainsKey(currentFields(orderEAN)) Then
@@ -206,7 +206,7 @@ Pass1Next:
                     End If
                 End If
 
-                If Not (chkNoPA.Checked Or orderPA = -1) Then
+                If Not (chkNoPA.Checked Or orderPA = NOTPRESENT) Then
                     ' A price error does not stop the remaining checks of the line.
                     If Not IsPrice(currentFields(orderPA)) Then errorLog.AppendFormat("La ligne {0} contient un prix d'achat invalide{1}", currentLineNumber, vbCrLf)
 
@@ -217,7 +217,7 @@ Pass1Next:
                     End If
                 End If
 
-                If Not (chkNoPAM.Checked Or orderPAM = -1) Then
+                If Not (chkNoPAM.Checked Or orderPAM = NOTPRESENT) Then
                     If Not IsPrice(currentFields(orderPAM)) Then errorLog.AppendFormat("La ligne {0} contient un prix d'achat moyen invalide{1}", currentLineNumber, vbCrLf)
 
                     If IsPrice(currentFields(orderPAM)) AndAlso GetDouble(currentFields(orderPAM)) = 0 And Not chkAllowPrixAchatMoyen0.Checked Then
@@ -225,7 +225,7 @@ Pass1Next:
                     End If
                 End If
 
-                If Not (chkNoPV.Checked Or orderPV = -1) Then
+                If Not (chkNoPV.Checked Or orderPV = NOTPRESENT) Then
                     If Not IsPrice(currentFields(orderPV)) Then errorLog.AppendFormat("La ligne {0} contient un prix de vente invalide{1}", currentLineNumber, vbCrLf)
 
                     If IsPrice(currentFields(orderPV)) AndAlso GetDouble(currentFields(orderPV)) = 0 And Not chkAllowPrixVente0.Checked Then
@@ -304,7 +304,7 @@ Pass1Next:
         End If
 
         If Not isOK AndAlso chkAutoReplaceEAN.Checked Then
-            changedCode = "¤" & initialCode
+            changedCode = autoEANIdentifier & initialCode
             isOK = True
         End If
 

@@ -123,7 +123,7 @@ Partial Public Class frmImport
                     coulHash(CStr(dv(i)("nom"))) = i3
                 Next
                 ' With the no-colour option, coulId takes the id of the default colour.
-                If chkNoCoul.Checked Then coulId = CInt(coulHash(Strings.Left(tbCoulDef.Text.Trim, 25)))
+                If chkNoCoul.Checked Then coulId = CInt(coulHash(Strings.Left(tbCoulDef.Text.Trim, maxCoulLength)))
 
                 '*******************************************************************
                 ' PHASE 2 : Sauvegarde des categories d'articles
@@ -170,7 +170,7 @@ Partial Public Class frmImport
                         rowGRC.EndEdit()
                         ' The length grid is only created when the import has a length column
                         ' (orderLong is -1 when it is absent).
-                        If orderLong <> -1 Then
+                        If orderLong <> NOTPRESENT Then
                             rowGRL = dv2GriC.AddNew()
                             rowGRL("nom") = "GRL_" & k
                             rowGRL("idCat") = row("id")
@@ -178,7 +178,7 @@ Partial Public Class frmImport
                         End If
                         DSPhase2.Update()
                         ' Put the object in the database cat hash table
-                        If orderLong <> -1 Then
+                        If orderLong <> NOTPRESENT Then
                             ' The ids are read only after DSPhase2.Update, so the CatInfo holds
                             ' the ids the database assigned.
                             DBCatHash(k) = New CatInfo(CInt(row("id")), CInt(rowGam("id")), CInt(rowGRC("id")), CInt(rowGRL("id")))
@@ -206,7 +206,7 @@ Partial Public Class frmImport
                             Exit Sub
                         End If
                         gamId = CInt(dv2Gam(i2)("id"))
-                        If orderLong = -1 Then
+                        If orderLong = NOTPRESENT Then
                             ' On cherche une grille taille
                             i2 = dv2GriC.Find(catId)
                             If i2 < 0 Then
@@ -250,9 +250,9 @@ Partial Public Class frmImport
                 For Each k As String In sCatHash.Keys
                     PerformStep()
                     ' On recupere le nom de la categorie sous la categorie et le nom de la catégorie
-                    Dim s As String = k.Substring(0, k.IndexOf("¤"))
+                    Dim s As String = k.Substring(0, k.IndexOf(FIELD_SEP))
                     Dim catId As Integer = CType(DBCatHash(s), CatInfo).CatId
-                    Dim sCatName As String = k.Substring(k.IndexOf("¤") + 1)
+                    Dim sCatName As String = k.Substring(k.IndexOf(FIELD_SEP) + 1)
                     i = dv.Find(sCatName, catId)
                     If i < 0 Then
                         row = dv.AddNew()
@@ -287,10 +287,10 @@ Partial Public Class frmImport
                     PerformStep()
                     ' Model keys split into name (0), sub-category (1), category (2) and supplier
                     ' (3). Article keys add colour (4), size (5) and length (6).
-                    modKeys = k.Split("¤"c)
+                    modKeys = k.Split(CChar(FIELD_SEP))
                     ' The lookup key is rebuilt in the category-first order used by sCatHash, the
                     ' reverse of the model key's order.
-                    sCatId = CType(DBSCatHash(modKeys(2) & "¤" & modKeys(1)), SCatInfo).SCatId
+                    sCatId = CType(DBSCatHash(modKeys(2) & FIELD_SEP & modKeys(1)), SCatInfo).SCatId
                     noFourn = CInt(fournHash(modKeys(3)))
                     i = dv.Find(modKeys(0), sCatId, noFourn)
 
@@ -301,7 +301,7 @@ Partial Public Class frmImport
                         row("idSCat") = sCatId
                         row("idFourn") = noFourn
                         row("idGri1") = CType(DBCatHash(modKeys(2)), CatInfo).GriTId
-                        If orderLong <> -1 Then row("idGri2") = CType(DBCatHash(modKeys(2)), CatInfo).GriLId
+                        If orderLong <> NOTPRESENT Then row("idGri2") = CType(DBCatHash(modKeys(2)), CatInfo).GriLId
                         row("observations") = CType(DBModHash(k), ModInfo).observation
                         row("visible") = True
                         row.EndEdit()
@@ -338,7 +338,7 @@ Partial Public Class frmImport
 
                     CType(DBModHash(k), ModInfo).modId = modId
                     CType(DBModHash(k), ModInfo).griTId = CType(DBCatHash(modKeys(2)), CatInfo).GriTId
-                    If orderLong <> -1 Then CType(DBModHash(k), ModInfo).griLId = CType(DBCatHash(modKeys(2)), CatInfo).GriLId
+                    If orderLong <> NOTPRESENT Then CType(DBModHash(k), ModInfo).griLId = CType(DBCatHash(modKeys(2)), CatInfo).GriLId
                     CType(DBModHash(k), ModInfo).gamId = CType(DBCatHash(modKeys(2)), CatInfo).GamId
                 Next
                 dv.Sort = ""
@@ -364,7 +364,7 @@ Partial Public Class frmImport
                 dvGrilleTaille.Sort = "idGri, idTail"
 
                 ' Setup grilles (if no size column in import)
-                If orderTail = -1 Then
+                If orderTail = NOTPRESENT Then
                     SetStatus("Finalisation")
                     dv.TableName = "grille"
                     For i = 0 To dv.Count - 1
@@ -380,7 +380,7 @@ Partial Public Class frmImport
                 End If
 
                 ' Setup gammes (if no color column in import)
-                If orderCoul = -1 Then
+                If orderCoul = NOTPRESENT Then
                     dv.TableName = "gamme"
                     For i = 0 To dv.Count - 1
                         If dvGamCoul.Find(dv(i)("id"), coulId) < 0 Then
@@ -427,24 +427,24 @@ Partial Public Class frmImport
                         PerformStep()
 
                         ' On recupere le modele, la categorie + sous cat + fourn, la couleur, taille et longueur
-                        modKeys = k.Split("¤"c)
+                        modKeys = k.Split(CChar(FIELD_SEP))
 
                         ' On cherche le modele dans la table
                         Dim ai As ArtInfo = CType(artHash(k), ArtInfo)
                         ' The model is found with the first four parts of the article key, which
                         ' form the DBModHash key.
-                        Dim mi As ModInfo = CType(DBModHash(modKeys(0) & "¤" & modKeys(1) & "¤" & modKeys(2) & "¤" & modKeys(3)), ModInfo)
+                        Dim mi As ModInfo = CType(DBModHash(modKeys(0) & FIELD_SEP & modKeys(1) & FIELD_SEP & modKeys(2) & FIELD_SEP & modKeys(3)), ModInfo)
                         ' The AddArticle parameters are created once before the loop. A parameter
                         ' is only changed when its column exists, so any parameter not set here
                         ' keeps the value it already had (idArt stays 0 when there is no article
                         ' column).
                         cpExec.ChangeParamValue("idMod", mi.modId, False)
-                        If orderArt <> -1 Then cpExec.ChangeParamValue("idArt", ai.code, False)
-                        If orderPA <> -1 Then cpExec.ChangeParamValue("dernierPA", ai.PA, False)
-                        If orderPAM <> -1 Then cpExec.ChangeParamValue("pam", ai.PAM, False)
+                        If orderArt <> NOTPRESENT Then cpExec.ChangeParamValue("idArt", ai.code, False)
+                        If orderPA <> NOTPRESENT Then cpExec.ChangeParamValue("dernierPA", ai.PA, False)
+                        If orderPAM <> NOTPRESENT Then cpExec.ChangeParamValue("pam", ai.PAM, False)
 
                         ' On verifie si on utilise un PV ou un PV global
-                        If orderPV <> -1 Then
+                        If orderPV <> NOTPRESENT Then
                             cpExec.ChangeParamValue("pv", ai.PV, False)
                         Else
                             If autoPV Then
@@ -455,10 +455,10 @@ Partial Public Class frmImport
                             End If
                         End If
 
-                        If orderEAN <> -1 Then cpExec.ChangeParamValue("codeB", ai.EAN, False) 'L'EAN est mis apres
+                        If orderEAN <> NOTPRESENT Then cpExec.ChangeParamValue("codeB", ai.EAN, False) 'L'EAN est mis apres
 
                         ' On cherche si on a une couleur ou une gamme couleur
-                        If orderCoul <> -1 Then ' On cherche si on a une couleur
+                        If orderCoul <> NOTPRESENT Then ' On cherche si on a une couleur
                             cpExec.ChangeParamValue("idcoul", coulHash(modKeys(4)), False)
                             ' Ajout manuel dans gam_coul
                             If dvGamCoul.Find(mi.gamId, coulHash(modKeys(4))) < 0 Then
@@ -478,7 +478,7 @@ Partial Public Class frmImport
                         End If
 
                         ' On cherche si on a une taille ou une grille taille
-                        If orderTail <> -1 Then
+                        If orderTail <> NOTPRESENT Then
                             ' Récupération ou création de la taille
                             cpExec.ChangeParamValue("idtail", tailLongHash(modKeys(5)), False) 'prochaine champs
 
@@ -509,7 +509,7 @@ Partial Public Class frmImport
 
                         ' A length is sent only when the import has a length column and this
                         ' article's length is non-empty. Otherwise idLong is sent as null.
-                        If orderLong <> -1 AndAlso modKeys(6).Length <> 0 Then
+                        If orderLong <> NOTPRESENT AndAlso modKeys(6).Length <> 0 Then
                             ' Récupération ou création de la longueur
                             cpExec.ChangeParamValue("idlong", tailLongHash(modKeys(6)), False)
 
@@ -542,7 +542,7 @@ Partial Public Class frmImport
                             ' code built from the returned article id and the prefix. The text
                             ' after "¤" is the old code (for example "¤123" gives "123"), and it
                             ' is logged only when non-empty.
-                            If ai.EAN.StartsWith("¤") Then
+                            If ai.EAN.StartsWith(autoEANIdentifier) Then
                                 Dim artId As Int64 = cpExec.GetLongParamValue("id")
                                 Dim oldCode As String = ai.EAN.Remove(0, 1)
                                 Dim EAN As String = BuildEAN(artId, EANPrefix)
@@ -575,7 +575,7 @@ Partial Public Class frmImport
 
                 ' The gam_coul and gri_tail links added during the article loop are saved here,
                 ' still inside the transaction.
-                If orderCoul <> -1 Or orderTail <> -1 Or orderLong <> -1 Then DSPhase4.Update()
+                If orderCoul <> NOTPRESENT Or orderTail <> NOTPRESENT Or orderLong <> NOTPRESENT Then DSPhase4.Update()
 
                 If hashEANChanges.Count <> 0 Then
                     Dim sb As New Text.StringBuilder()

@@ -257,7 +257,7 @@ Partial Public Class frmImport
         builder.IntegratedSecurity = False
         builder.UserID = My.Settings.DBUser
         builder.Password = My.Settings.DBPassword
-        builder.ConnectTimeout = maxTailLongLength
+        builder.ConnectTimeout = 10
         Return builder.ConnectionString
     End Function
 
@@ -398,62 +398,62 @@ Partial Public Class frmImport
             ' its default text is shown instead.
             sb.AppendLine("Modèle: " & currentLine(Me.orderModel))
             sb.AppendLine("Catégorie: " & currentLine(Me.orderCat))
-            If Me.orderSCat = -1 Then
+            If Me.orderSCat = NOTPRESENT Then
                 sb.AppendLine("Sous catégorie (défaut): " & Me.tbScatDef.Text.Trim)
             Else
                 sb.AppendLine("Sous catégorie: " & currentLine(Me.orderSCat))
             End If
 
-            If Me.orderFourn = -1 Then
+            If Me.orderFourn = NOTPRESENT Then
                 sb.AppendLine("Fournisseur (défaut): " & Me.tbFournDef.Text.Trim)
             Else
                 sb.AppendLine("Fournisseur: " & currentLine(Me.orderFourn))
             End If
 
-            If Me.orderCrit <> -1 Then
+            If Me.orderCrit <> NOTPRESENT Then
                 sb.AppendLine("Critère: " & currentLine(Me.orderCrit))
             End If
 
-            If Me.orderObs <> -1 Then
+            If Me.orderObs <> NOTPRESENT Then
                 sb.AppendLine("Observation: " & currentLine(Me.orderObs))
             End If
 
-            If Me.orderArt <> -1 Then
+            If Me.orderArt <> NOTPRESENT Then
                 sb.AppendLine("Code article: " & currentLine(Me.orderArt))
             End If
 
-            If Me.orderEAN <> -1 Then
+            If Me.orderEAN <> NOTPRESENT Then
                 sb.AppendLine("Code EAN: " & currentLine(Me.orderEAN))
             End If
 
-            If Me.orderCoul = -1 Then
+            If Me.orderCoul = NOTPRESENT Then
                 sb.AppendLine("Couleur (défaut): " & Me.tbCoulDef.Text.Trim)
             Else
                 sb.AppendLine("Couleur: " & currentLine(Me.orderCoul))
             End If
 
-            If Me.orderTail = -1 Then
+            If Me.orderTail = NOTPRESENT Then
                 sb.AppendLine("Taille (défaut): " & Me.tbTailDef.Text.Trim)
             Else
                 sb.AppendLine("Taille: " & currentLine(Me.orderTail))
             End If
 
-            If Me.orderLong <> -1 Then
+            If Me.orderLong <> NOTPRESENT Then
                 sb.AppendLine("Longueur: " & currentLine(Me.orderLong))
             End If
 
             ' Every price conversion sits in this block so that a wrong decimal separator aborts
             ' the preview with a single message.
             Try
-                If Me.orderPA <> -1 Then
+                If Me.orderPA <> NOTPRESENT Then
                     sb.AppendLine(String.Format("Prix achat: {0:c}", GetDouble(currentLine(Me.orderPA))))
                 End If
 
-                If Me.orderPAM <> -1 Then
+                If Me.orderPAM <> NOTPRESENT Then
                     sb.AppendLine(String.Format("P.A. Moyen: {0:c}", GetDouble(currentLine(Me.orderPAM))))
                 End If
 
-                If Me.orderPV = -1 Then
+                If Me.orderPV = NOTPRESENT Then
                     If Me.chkAutoPV.Checked AndAlso Me.chkAutoPV.Enabled Then
                         ' With no selling-price column, the preview computes purchase price times
                         ' margin and then applies UcArrondi1's rounding. For example, a price of

@@ -260,7 +260,7 @@ Partial Public Class frmImport
     ''' </summary>
     Private Class ArtInfo
         Public lineCnt As Integer
-        Public EAN As String = "¤"
+        Public EAN As String = autoEANIdentifier
         Public PA As Double
         Public PAM As Double
         Public PV As Double
