@@ -22,11 +22,11 @@ Partial Public Class frmImport
     ''' </summary>
     Private Function FillStructure() As Boolean
         Dim lineNum As Int32
-        Dim colArray, modelStr, sCatStr, catStr, critStr, nomFourn, nomMod, nomCrit, nomCol, nomTail, EANStr, nomLong, combStr As String
+        Dim artKey, modelStr, sCatStr, catStr, critStr, nomFourn, nomMod, nomCrit, nomCol, nomTail, EANStr, nomLong, combStr As String
         Dim sCatNameHash, modNameHash As Hashtable
         Dim errString, warnString As New StringBuilder
         Dim idArt As Int64
-        Dim myTSExists, myTSINS As cProcExec
+        Dim cpArtInfo, cpEAN As cProcExec
 
         sCatStr = tbScatDef.Text.Trim
         nomFourn = tbFournDef.Text.Trim.ToUpper
@@ -90,20 +90,20 @@ Partial Public Class frmImport
             tfp.TrimWhiteSpace = True
             ' Both commands are built once and reused for every line, with only the parameter
             ' values changed.
-            myTSExists = New cProcExec(GetCxString(), "GetArtGeneralInfo")
-            myTSExists.AddParam("idArt", 0L, ParameterDirection.InputOutput)
-            myTSExists.AddParam("codeEAN", "", 15, ParameterDirection.InputOutput)
-            myTSExists.AddParam("nomFourn", "", maxFournLength, ParameterDirection.Output)
-            myTSExists.AddParam("nomMod", "", maxModelLength, ParameterDirection.Output)
-            myTSExists.AddParam("nomSCat", "", maxSCatLength, ParameterDirection.Output)
-            myTSExists.AddParam("nomCat", "", maxCatLength, ParameterDirection.Output)
-            myTSExists.AddParam("couleur", "", maxCoulLength, ParameterDirection.Output)
-            myTSExists.AddParam("taille", "", maxTailLongLength, ParameterDirection.Output)
-            myTSExists.AddParam("longueur", "", maxTailLongLength, ParameterDirection.Output)
+            cpArtInfo = New cProcExec(GetCxString(), "GetArtGeneralInfo")
+            cpArtInfo.AddParam("idArt", 0L, ParameterDirection.InputOutput)
+            cpArtInfo.AddParam("codeEAN", "", 15, ParameterDirection.InputOutput)
+            cpArtInfo.AddParam("nomFourn", "", maxFournLength, ParameterDirection.Output)
+            cpArtInfo.AddParam("nomMod", "", maxModelLength, ParameterDirection.Output)
+            cpArtInfo.AddParam("nomSCat", "", maxSCatLength, ParameterDirection.Output)
+            cpArtInfo.AddParam("nomCat", "", maxCatLength, ParameterDirection.Output)
+            cpArtInfo.AddParam("couleur", "", maxCoulLength, ParameterDirection.Output)
+            cpArtInfo.AddParam("taille", "", maxTailLongLength, ParameterDirection.Output)
+            cpArtInfo.AddParam("longueur", "", maxTailLongLength, ParameterDirection.Output)
 
-            myTSINS = New cProcExec(GetCxString(), "UpdateEAN")
-            myTSINS.AddParam("id", 0L, ParameterDirection.Input)
-            myTSINS.AddParam("code", "", 15, ParameterDirection.Input)
+            cpEAN = New cProcExec(GetCxString(), "UpdateEAN")
+            cpEAN.AddParam("id", 0L, ParameterDirection.Input)
+            cpEAN.AddParam("code", "", 15, ParameterDirection.Input)
 
             Do Until tfp.EndOfData
                 Dim fields As String()
@@ -277,14 +277,14 @@ Partial Public Class frmImport
                     Continue Do
                 End If
 
-                colArray = modelStr & FIELD_SEP & nomCol & FIELD_SEP & nomTail & FIELD_SEP & nomLong
+                artKey = modelStr & FIELD_SEP & nomCol & FIELD_SEP & nomTail & FIELD_SEP & nomLong
 
                 'verifie si l'article est le meme que le precedent, si c'est le cas, met le modele
                 ' dans une liste qui sera traitee plus tard avec une case a cocher pour changer le nom du modele
-                If artHash.ContainsKey(colArray) Then
+                If artHash.ContainsKey(artKey) Then
                     Dim oldModelStr As String
                     oldModelStr = nomMod
-                    While artHash.ContainsKey(colArray)
+                    While artHash.ContainsKey(artKey)
                         nomMod &= "£"
                         modelStr = nomMod & FIELD_SEP & sCatStr & FIELD_SEP & catStr & FIELD_SEP & nomFourn
                         If Not modelHash.ContainsKey(modelStr) Then
@@ -296,7 +296,7 @@ Partial Public Class frmImport
                                 DBModHash.Add(modelStr, New ModInfo(critStr, fields(orderObs)))
                             End If
                         End If
-                        colArray = modelStr & FIELD_SEP & nomCol & FIELD_SEP & nomTail & FIELD_SEP & nomLong
+                        artKey = modelStr & FIELD_SEP & nomCol & FIELD_SEP & nomTail & FIELD_SEP & nomLong
                     End While
                 End If
 
@@ -311,19 +311,19 @@ Partial Public Class frmImport
                     If Not EANStr.StartsWith(autoEANIdentifier) Then
                         ' idArt is reset to -1 before each run so that -1 afterwards means no
                         ' article has this EAN.
-                        myTSExists.ChangeParamValue("idArt", -1, False)
-                        myTSExists.ChangeParamValue("codeEAN", EANStr, False)
-                        myTSExists.Exec()
-                        idArt = myTSExists.GetLongParamValue("idArt")
+                        cpArtInfo.ChangeParamValue("idArt", -1, False)
+                        cpArtInfo.ChangeParamValue("codeEAN", EANStr, False)
+                        cpArtInfo.Exec()
+                        idArt = cpArtInfo.GetLongParamValue("idArt")
 
                         If idArt <> -1 Then
                             If chkRemoveOldEAN.Checked Then
                                 'supprime le code EAN existant l'article
                                 'on change le debut du code EAN par 666666 pour montrer qu'il a été remplacé
                                 Try
-                                    myTSINS.ChangeParamValue("id", idArt, False)
-                                    myTSINS.ChangeParamValue("code", BuildEAN(idArt, "666666"), False)
-                                    myTSINS.Exec()
+                                    cpEAN.ChangeParamValue("id", idArt, False)
+                                    cpEAN.ChangeParamValue("code", BuildEAN(idArt, "666666"), False)
+                                    cpEAN.Exec()
                                 Catch ex As Exception
                                     errString.AppendFormat("La ligne {0} contient un code EAN déjà existant dans la base et qui n'a pas pu être remplacé: {1}" & vbNewLine, lineNum, EANStr)
                                 End Try
@@ -360,14 +360,14 @@ Partial Public Class frmImport
                 Catch ex As Exception
                     errString.AppendFormat("La ligne {0} contient un prix invalide" & vbNewLine, lineNum)
                 Finally
-                    ' Finally registers the article even when a price fails to parse. colArray is
+                    ' Finally registers the article even when a price fails to parse. artKey is
                     ' unique at this point because of the loop above, so Add cannot hit a
                     ' duplicate key.
-                    artHash.Add(colArray, art)
+                    artHash.Add(artKey, art)
                 End Try
             Loop
-            myTSINS.Dispose()
-            myTSExists.Dispose()
+            cpEAN.Dispose()
+            cpArtInfo.Dispose()
         End Using
         ' The name tables hold uncut names while the file is read. Cutting happens here, after
         ' every line has been seen, so collisions between different long names can be detected.
@@ -444,7 +444,7 @@ Partial Public Class frmImport
     ''' digit is 10 − 9 = 1.
     ''' </summary>
     Private Function ComputeEANCheck(ByVal EAN As String) As Int32
-        Dim oddVal, evenVal, CEP As Integer
+        Dim oddVal, evenVal, checkDigit As Integer
         Dim j As Integer
 
         'calcule la somme des chiffres impairs (on compte à partir du 2eme donc, 1,3,5 etc...)
@@ -458,18 +458,18 @@ Partial Public Class frmImport
         Next
 
         'ajoute à l'étape précédente le produit de la somme obtenue par 3
-        CEP = (oddVal * 3) + evenVal
+        checkDigit = (oddVal * 3) + evenVal
 
         'calcule le plus petit nombre qui additionné à l'étape précédente donne un multiple de 10
-        If CEP Mod 10 = 0 Then
-            CEP = 0
+        If checkDigit Mod 10 = 0 Then
+            checkDigit = 0
         Else
             ' The result is always 0 to 9. A sum that is already a multiple of 10 gives 0 rather
             ' than 10, which keeps the check to a single digit.
-            CEP = 10 - (CEP Mod 10)
+            checkDigit = 10 - (checkDigit Mod 10)
         End If
 
-        Return CEP
+        Return checkDigit
     End Function
 
     ''' <summary>

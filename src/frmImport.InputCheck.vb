@@ -10,12 +10,12 @@ Partial Public Class frmImport
     ''' fields. On failure it shows a message and returns False.
     ''' </summary>
     Private Function CheckPositions() As Boolean
-        Dim prevents() As C1.Win.C1Input.C1TextBox = {tbArtPos, tbCoulPos, tbTailPos, tbLongPos, tbModelPos, tbFournPos, tbCatPos, tbSCatPos, tbCritPos, tbEANPos, tbPAPos, tbPAMPos, tbPVPos, tbObsPos}
+        Dim positionBoxes() As C1.Win.C1Input.C1TextBox = {tbArtPos, tbCoulPos, tbTailPos, tbLongPos, tbModelPos, tbFournPos, tbCatPos, tbSCatPos, tbCritPos, tbEANPos, tbPAPos, tbPAMPos, tbPVPos, tbObsPos}
         Dim currentPos As C1.Win.C1Input.C1TextBox
         Dim currentValue As Integer
 
         posList.Clear()
-        For Each currentPos In prevents
+        For Each currentPos In positionBoxes
             ' Read-only boxes are columns not in the file and take no position.
             If Not currentPos.ReadOnly Then
                 currentValue = CInt(currentPos.Text)
