@@ -7,7 +7,7 @@ Imports System.Data.SqlClient
 Public Class cProcExec
     Implements IDisposable
 
-    ' Attrobute
+    ' Attributs
     Private disposed As Boolean = False
     Private procName As String
     Private displayError As Boolean = True
@@ -15,7 +15,7 @@ Public Class cProcExec
     ' Connection a la base de donnée
     Private cx As SqlConnection = Nothing
     Private sqlCommand As SqlCommand = Nothing
-    Private procParamSep As Char = Chr(166) ' Using Â¦
+    Private procParamSep As Char = Chr(166) ' Using ¦
 
 #Region "Constructeur et disposeur"
     Public Shadows Sub Dispose() Implements IDisposable.Dispose
@@ -77,7 +77,7 @@ Public Class cProcExec
     End Sub
 #End Region
 
-#Region "Methode de gestion de parmetres"
+#Region "Methode de gestion de paramètres"
     Public Sub AddParam(ByVal paramName As String, ByVal paramVal As Object, Optional ByVal direction As ParameterDirection = ParameterDirection.Input)
         Dim param As New SqlParameter("@" & paramName, paramVal)
         param.Direction = direction
@@ -94,7 +94,7 @@ Public Class cProcExec
         sqlCommand.Parameters("@" & paramName).Value = paramVal
     End Sub
 
-    'Utilis seulement pour les varchar et char de std db
+    'Utilisé seulement pour les varchar et char de std db
     Public Sub AddParam(ByVal paramName As String, ByVal paramVal As String, ByVal size As Integer, ByVal direction As ParameterDirection)
         Dim param As New SqlParameter("@" & paramName, SqlDbType.VarChar, size)
         param.Direction = direction
@@ -168,11 +168,7 @@ Public Class cProcExec
     Public Function ExecReader() As SqlDataReader
         ' The caller owns the reader and must close it before this connection runs another
         ' command.
-        Dim reader As SqlDataReader = Nothing
-
-        reader = sqlCommand.ExecuteReader
-
-        Return reader
+        Return sqlCommand.ExecuteReader
     End Function
 
 #End Region
@@ -210,13 +206,13 @@ Public Class cProcExec
             Return False
         End If
 
-        'on doit avoir exactement le mme nombre de param
+        'on doit avoir exactement le même nombre de param
         If strArray.Length - 2 <> sqlCommand.Parameters.Count Then
             Return False
         End If
 
         For index = 0 To sqlCommand.Parameters.Count - 1
-            If strArray(index + 1).ToString = "{System.DBNull}" Then
+            If strArray(index + 1) = "{System.DBNull}" Then
                 sqlCommand.Parameters(index).Value = DBNull.Value
             Else
                 ' Types not listed here keep their current value. CDbl and CDate parse with the

@@ -12,9 +12,8 @@ Partial Public Class frmImport
         Using newConnection As New System.Data.SqlClient.SqlConnection(GetCxString)
             Dim newCx As C1.Data.SchemaObjects.Connection = schemaDef.Schema.Connections(0)
             Dim dv As New C1DataView()
-            Dim dv2 As New C1DataView()
             Dim row As C1DataRow = Nothing
-            Dim i As Integer, i2 As Integer, i3 As Integer
+            Dim i As Integer, i2 As Integer
             Dim coulId As Integer = -1
             Dim tailId As Integer = -1
             Dim modifCount As Integer = 0
@@ -98,8 +97,7 @@ Partial Public Class frmImport
                 DSPhase1.Update()
                 'Fill the hash with the id. We use tailLongHash table for both sizes and length
                 For i = 0 To dv.Count - 1
-                    i2 = CInt(dv(i)("id"))
-                    tailLongHash(CStr(dv(i)("nom"))) = i2
+                    tailLongHash(CStr(dv(i)("nom"))) = CInt(dv(i)("id"))
                 Next
                 ' With the no-size option, tailId takes the id of the default size (cut as
                 ' FillStructure cuts it).
@@ -119,8 +117,7 @@ Partial Public Class frmImport
                 DSPhase1.Update()
                 'Fill the hash with the id
                 For i = 0 To dv.Count - 1
-                    i3 = CInt(dv(i)("id"))
-                    coulHash(CStr(dv(i)("nom"))) = i3
+                    coulHash(CStr(dv(i)("nom"))) = CInt(dv(i)("id"))
                 Next
                 ' With the no-colour option, coulId takes the id of the default colour.
                 If chkNoCoul.Checked Then coulId = CInt(coulHash(Strings.Left(tbCoulDef.Text.Trim, maxCoulLength)))
@@ -250,8 +247,8 @@ Partial Public Class frmImport
                 For Each k As String In sCatHash.Keys
                     PerformStep()
                     ' On recupere le nom de la categorie sous la categorie et le nom de la catégorie
-                    Dim s As String = k.Substring(0, k.IndexOf(FIELD_SEP))
-                    Dim catId As Integer = CType(DBCatHash(s), CatInfo).CatId
+                    Dim catName As String = k.Substring(0, k.IndexOf(FIELD_SEP))
+                    Dim catId As Integer = CType(DBCatHash(catName), CatInfo).CatId
                     Dim sCatName As String = k.Substring(k.IndexOf(FIELD_SEP) + 1)
                     i = dv.Find(sCatName, catId)
                     If i < 0 Then
@@ -421,7 +418,7 @@ Partial Public Class frmImport
                     cpEAN.AddParam("id", 0L, ParameterDirection.Input)
                     cpEAN.AddParam("code", "", 15, ParameterDirection.Input)
 
-                    Dim EANPrefix As String = CStr(CType(tbEANPrefix, C1.Win.C1Input.C1TextBox).Value)
+                    Dim EANPrefix As String = CStr(tbEANPrefix.Value)
 
                     For Each k As String In artHash.Keys
                         PerformStep()

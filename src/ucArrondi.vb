@@ -76,14 +76,14 @@ Public Class ucArrondi
                         ElseIf dec >= 75 Then
                             Return Math.Ceiling(val)
                         Else
-                            Return Math.Floor(val) + 1 / 2
+                            Return Math.Floor(val) + 0.5
                         End If
                     Case SensArrondi.Inferieur
                         dec = Math.Floor((val Mod 1) * 100)
                         If dec < 50 Then
                             Return Math.Floor(val)
                         Else
-                            Return Math.Floor(val) + 1 / 2
+                            Return Math.Floor(val) + 0.5
                         End If
                     Case SensArrondi.Superieur
                         dec = Math.Ceiling((val Mod 1) * 100)
@@ -92,7 +92,7 @@ Public Class ucArrondi
                         If dec = 0 Then
                             Return Math.Floor(val)
                         ElseIf dec <= 50 Then
-                            Return Math.Floor(val) + 1 / 2
+                            Return Math.Floor(val) + 0.5
                         Else
                             Return Math.Floor(val) + 1
                         End If
